@@ -27,6 +27,11 @@ Partial Public Class HttpPostClient
     Public Sub New()
         Me.New(SERVER_DEFAULT_HOSTNAME, SERVER_DEFAULT_PORT_NUMBER, SERVER_URI_PATH)
     End Sub
+    Public Sub New(ByVal HostName As String, ByVal PortNumber As Integer, ByVal UriPath As String)
+        mHostName = HostName
+        mPortNumber = PortNumber
+        mUriPath = UriPath
+    End Sub
     '-------------------------------------------------------------------------------
     ' Properties
     '-------------------------------------------------------------------------------

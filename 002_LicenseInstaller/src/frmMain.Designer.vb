@@ -32,7 +32,7 @@ Partial Class frmMain
         '
         'ofd
         '
-        Me.ofd.FileName = "OpenFileDialog1"
+        Me.ofd.FileName = ""
         '
         'txtLicenseFile
         '
