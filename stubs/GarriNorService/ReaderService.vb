@@ -94,7 +94,7 @@ Public Class ReaderService
                     Found.Add(mRounds(Name).Dequeue())
                 End While
                 Return (New PollInventoryResponse(Name, True, Found, mRounds(Name).Count))
-            Case Else
+            Case Else ' StopInventoryRequest, the last reader request
                 If ErrMsg Is Nothing Then mRounds.Remove(Name)
                 Return (New StopInventoryResponse(Name, ErrMsg Is Nothing, ErrMsg))
         End Select
