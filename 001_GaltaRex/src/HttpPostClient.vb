@@ -189,8 +189,11 @@ Partial Public Class HttpPostClient
             Request.Timeout = 20000 'milliseconds
 
             ReqStream = Request.GetRequestStream
-            ReqStream.Write(ByteRequest, 0, ByteRequest.Length)
-            ReqStream.Close()
+            Try
+                ReqStream.Write(ByteRequest, 0, ByteRequest.Length)
+            Finally
+                ReqStream.Close()
+            End Try
 
             Response = Nothing
             ' This has its own Try so that a failed or timed-out response still reaches the
@@ -200,6 +203,8 @@ Partial Public Class HttpPostClient
                 Response = Request.GetResponse
             Catch ex As System.Net.WebException
                 SetLastExecuteStatus(False, ex.Message)
+                ' An error status such as 404 comes with a response that holds the connection.
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 Response = Nothing
             Catch ex As Exception
                 SetLastExecuteStatus(False, ex.Message)
@@ -212,12 +217,14 @@ Partial Public Class HttpPostClient
                 ' none. The charset in the response Content-Type is not consulted.
                 RspStreamReader = New IO.StreamReader(RspStream, True)
 
-                RspText = RspStreamReader.ReadToEnd
+                Try
+                    RspText = RspStreamReader.ReadToEnd
+                Finally
+                    RspStreamReader.Close()
+                    RspStream.Close()
 
-                RspStreamReader.Close()
-                RspStream.Close()
-
-                Response.Close()
+                    Response.Close()
+                End Try
 
                 SetLastExecuteStatus(True, "Success")
             End If
