@@ -10,7 +10,6 @@ Namespace GarriNor
 
 
 #Region "XmlMessage"
-#Region "XmlMessage just above the line"
     ''' <summary>
     ''' This is the base of every message. Its XML root element is named after the concrete class,
     ''' which is how the untyped XmlDeserialize tells messages apart. nq makes the debugger show
@@ -121,12 +120,10 @@ Namespace GarriNor
         End Function
 
     End Class
-#End Region
 
 #End Region
 
 #Region "XmlRequest"
-#Region "XmlRequest just above the line"
     Public MustInherit Class XmlRequest
         Inherits XmlMessage
 
@@ -136,10 +133,8 @@ Namespace GarriNor
 
     End Class
 #End Region
-#End Region
 
 #Region "XmlResponse"
-#Region "XmlResponse just above the line"
     Public MustInherit Class XmlResponse
         Inherits XmlMessage
 
@@ -168,7 +163,6 @@ Namespace GarriNor
         End Function
 
     End Class
-#End Region
     ''' <summary>
     ''' The untyped XmlDeserialize can return this type in place of the expected response. It is
     ''' last in ConcreteMessageTypes.
@@ -195,7 +189,6 @@ Namespace GarriNor
 #End Region
 
 #Region "EchoRequest and Response"
-#Region "EchoRequest just above the line"
     <Serializable(), XmlInclude(GetType(EchoRequest))> _
     Public Class EchoRequest
         Inherits XmlRequest
@@ -221,7 +214,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of EchoRequest)(XmlText))
         End Function
     End Class
-#End Region
 
     <Serializable(), XmlInclude(GetType(EchoRequest))> _
     Public Class EchoResponse
@@ -253,7 +245,6 @@ Namespace GarriNor
 #End Region
 
 #Region "ReaderRequest"
-#Region "ReaderRequest just above the line"
     ''' <summary>
     ''' This is the common base for the tag and inventory messages, which all carry ReaderName. It
     ''' is abstract and so is not in ConcreteMessageTypes.
@@ -298,12 +289,10 @@ Namespace GarriNor
         End Function
 
     End Class
-#End Region
 
 #End Region
 
 #Region "ReadTagRequest and Response"
-#Region "ReadTagRequest just above the line"
     <Serializable(), XmlInclude(GetType(ReadTagRequest))> _
     Public Class ReadTagRequest
         Inherits ReaderRequest
@@ -327,7 +316,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of ReadTagRequest)(XmlText))
         End Function
     End Class
-#End Region
 
     <Serializable(), XmlInclude(GetType(ReadTagResponse))> _
     Public Class ReadTagResponse
@@ -365,7 +353,6 @@ Namespace GarriNor
 #End Region
 
 #Region "WriteTagRequest and Response"
-#Region "WriteTagRequest just above the line"
     <Serializable(), XmlInclude(GetType(WriteTagRequest))> _
     Public Class WriteTagRequest
         Inherits ReaderRequest
@@ -395,7 +382,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of WriteTagRequest)(XmlText))
         End Function
     End Class
-#End Region
     <Serializable(), XmlInclude(GetType(WriteTagResponse))> _
     Public Class WriteTagResponse
         Inherits ReaderResponse
@@ -418,7 +404,6 @@ Namespace GarriNor
 #End Region
 
 #Region "StartInventoryRequest and Response"
-#Region "StartInventoryRequest just above the line"
     <Serializable(), XmlInclude(GetType(StartInventoryRequest))> _
     Public Class StartInventoryRequest
         Inherits ReaderRequest
@@ -438,7 +423,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of StartInventoryRequest)(XmlText))
         End Function
     End Class
-#End Region
 
     <Serializable(), XmlInclude(GetType(StartInventoryResponse))> _
     Public Class StartInventoryResponse
@@ -463,7 +447,6 @@ Namespace GarriNor
 #End Region
 
 #Region "PollInventoryRequest and Response"
-#Region "PollInventoryRequest just above the line"
     <Serializable(), XmlInclude(GetType(PollInventoryRequest))> _
     Public Class PollInventoryRequest
         Inherits ReaderRequest
@@ -490,7 +473,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of PollInventoryRequest)(XmlText))
         End Function
     End Class
-#End Region
 
     <Serializable(), XmlInclude(GetType(PollInventoryResponse))> _
     Public Class PollInventoryResponse
@@ -535,7 +517,6 @@ Namespace GarriNor
 #End Region
 
 #Region "StopInventoryRequest and Response"
-#Region "StopInventoryRequest just above the line"
     <Serializable(), XmlInclude(GetType(StopInventoryRequest))> _
     Public Class StopInventoryRequest
         Inherits ReaderRequest
@@ -555,7 +536,6 @@ Namespace GarriNor
             Return (Helper.XmlDeserialize(Of StopInventoryRequest)(XmlText))
         End Function
     End Class
-#End Region
 
     <Serializable(), XmlInclude(GetType(StopInventoryResponse))> _
     Public Class StopInventoryResponse
@@ -584,7 +564,6 @@ Namespace GarriNor
 #End Region
 
 #Region "StringWriterWithEncoding"
-#Region "StringWriterWithEncoding just above the line"
     ''' <summary>
     ''' A plain StringWriter reports UTF-16. Overriding Encoding makes XmlSerializer write
     ''' encoding="utf-8" in the declaration, which matches the UTF-8 bytes that ExecuteRequest
@@ -635,11 +614,9 @@ Namespace GarriNor
         End Property
 
     End Class
-#End Region
 
 #End Region
 #Region "Helper"
-#Region "Helper just above the line"
     Public Module Helper
 
         ''' <summary>
@@ -717,7 +694,6 @@ Namespace GarriNor
         End Function
 
     End Module
-#End Region
 
 #End Region
 
