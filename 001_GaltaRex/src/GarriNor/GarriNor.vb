@@ -99,7 +99,7 @@ Namespace GarriNor
             For Each MsgType In ConcreteMessageTypes
                 Try
                     MsgObj = CType(Helper.XmlDeserialize(XmlText, MsgType), XmlMessage)
-                    Return (CType(MsgObj, XmlMessage))
+                    Return (MsgObj)
                 Catch
                     Continue For
                 End Try
