@@ -27,7 +27,7 @@ Public Class frmMain
         txtRevReaderId.Text = "DemoRevolution"
 
         ' Initialize HTTP POST Client
-        mClient = New HttpPostClient("localhost", 14220, "/")
+        mClient = New HttpPostClient("localhost", HttpPostClient.SERVER_DEFAULT_PORT_NUMBER, "/")
 
     End Sub
 
