@@ -93,7 +93,6 @@ Public Class frmMain
         Dim WriteTagReq As New GarriNor.WriteTagRequest(txtM5eReaderId.Text, txtWriteTagResult.Text)
 
         ' send write tag request and wait for response
-        Dim ErrRsp As GarriNor.ErrorResponse = Nothing
         Dim WriteTagRsp As GarriNor.WriteTagResponse = Nothing
 
         If TransactWithServer(WriteTagReq, WriteTagRsp) Then
