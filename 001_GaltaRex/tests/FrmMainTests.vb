@@ -96,7 +96,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub RepliesOfAnotherKindAreReportedByKind()
         Service.Stop()
-        Using Server As New FixedReplyListener(14220, New GarriNor.ErrorResponse("Reader offline").XmlSerialize())
+        Using Server As New FixedReplyListener(HttpPostClient.SERVER_DEFAULT_PORT_NUMBER, New GarriNor.ErrorResponse("Reader offline").XmlSerialize())
             Assert.Equal({"Transaction Failed: Request Failed: Reader offline"}, Press(Main.tpgRG900, Main.btnReadTag))
             Server.Reply = New GarriNor.EchoResponse("Hello").XmlSerialize()
             Assert.Equal({"Transaction Failed: Request Failed: Unexpected Xml Response: EchoResponse"}, Press(Main.tpgRG900, Main.btnReadTag))
